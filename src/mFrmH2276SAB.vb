@@ -133,6 +133,7 @@ Partial Public Class mFrmH2276SAB
         gFrmMs_Get.mcnnMate = gobjCommDB.mcnnMate
         gFrm集計明細.gcnnMate = gobjCommDB.mcnnMate
         gFrm集計合計.gcnnMate = gobjCommDB.mcnnMate
+        gFrmモニター明細.gcnnMate = gobjCommDB.mcnnMate
         gFrmプリント範囲.mcnnMate = gobjCommDB.mcnnMate
         gobjURTZ.mcnnMate = gobjCommDB.mcnnMate
 
