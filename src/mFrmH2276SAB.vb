@@ -201,6 +201,8 @@ Partial Public Class mFrmH2276SAB
         mstrCommand = Command()
 
         subXml_画面定義_Read()
+        ' A damaged layout file has closed the form, and FormClosed has released the shared objects.
+        If IsDisposed Then Exit Sub
         '**************************************************
         ' マスタより単レコード読込みのため必要な変数の初期化
         '**************************************************
@@ -279,6 +281,8 @@ Partial Public Class mFrmH2276SAB
 
     Private Sub FrmH2276SAB_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Dim i As Integer
+        ' Mono raises Shown even for a form closed during Load.
+        If IsDisposed Then Exit Sub
         With gFrmプリント範囲
             ' The handlers are attached before the dialog opens, so its first Shown event already
             ' reaches this form.

@@ -144,6 +144,7 @@ Namespace Frmプリント範囲
         Private ReadOnly mlbl項目(23) As Label
         Private ReadOnly mtxtFrom(23) As NnsTextBox.NnsTextBox
         Private ReadOnly mtxtTo(23) As NnsTextBox.NnsTextBox
+        Private ReadOnly mblnErr項目(23) As Boolean
 
         Public ReadOnly txt店舗From As NnsTextBox.NnsTextBox
         Public ReadOnly lbl店舗NmFrom As New Label With {.AutoSize = True, .Visible = False}
@@ -284,8 +285,11 @@ Namespace Frmプリント範囲
 
         Private Sub txt_Enter(sender As Object, e As EventArgs)
             Dim intI As Integer = CInt(CType(sender, Control).Tag)
-            CntFP.mcntFPstrMsg = Trim(gudt項目Data(intI).mstrMemo1)
-            CntFP.cntsubFP_Disp(5)
+            ' 案内はメッセージ行が空いているときだけ出す（処理のメッセージを消さない）
+            If CntFP.mcntFPstrMsg = "" Then
+                CntFP.mcntFPstrMsg = Trim(gudt項目Data(intI).mstrMemo1)
+                CntFP.cntsubFP_Disp(5)
+            End If
             RaiseEvent Frmプリント範囲_Got(intI)
         End Sub
 
@@ -305,15 +309,16 @@ Namespace Frmプリント範囲
             End If
         End Sub
 
-        ' 項目チェック：範囲内の数字（日付項目は有効な日付）で From ≦ To。
-        ' 正しければエラーを解除して _Lost を、誤りならエラーにして案内を表示する
+        ' 項目チェック：範囲内の数字（日付項目は有効な日付）で From ≦ To。正しければその項目の
+        ' エラーを解除して _Lost を、誤りなら案内を表示する。どれかの項目が誤りの間 mblnERR_On
         Private Sub sub項目Check(ByVal intI As Integer)
             Dim blnOK As Boolean = fnc値Check(intI, mtxtFrom(intI))
             If blnOK AndAlso mtxtTo(intI).Visible Then
                 blnOK = fnc値Check(intI, mtxtTo(intI)) AndAlso
                         CLng(Replace(mtxtFrom(intI).Text, "/", "")) <= CLng(Replace(mtxtTo(intI).Text, "/", ""))
             End If
-            mblnERR_On = Not blnOK
+            mblnErr項目(intI) = Not blnOK
+            mblnERR_On = mblnErr項目.Contains(True)
             If blnOK Then
                 RaiseEvent Frmプリント範囲_Lost(intI)
             Else

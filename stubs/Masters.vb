@@ -27,10 +27,15 @@ Namespace clsCommDB
             Return dt
         End Function
 
+        ' 見つからないとき、読込みに失敗したとき (ログ出力) は Nothing
         Protected Function fnc1行(ByVal strSQL As String, ParamArray objPara() As Object) As DataRow
-            Dim dt As DataTable = fncTable(strSQL, objPara)
-            If dt.Rows.Count = 0 Then Return Nothing
-            Return dt.Rows(0)
+            Try
+                Dim dt As DataTable = fncTable(strSQL, objPara)
+                If dt.Rows.Count > 0 Then Return dt.Rows(0)
+            Catch ex As Exception
+                mobjcommDB?.psbログ出力ERR(Me.GetType().Name, strSQL, ex)
+            End Try
+            Return Nothing
         End Function
     End Class
 
