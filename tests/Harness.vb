@@ -101,19 +101,28 @@ Public Module Harness
     End Function
 
     ' Starts the program (its Sub Main) and takes the steps one after another on its UI thread: each is
-    ' tried every 100 ms until it gives True. A step may open a modal screen; the next ones run while it is open.
+    ' tried every 100 ms until it gives True. A step may open a modal screen; the next ones run while it
+    ' is open (each tick comes from a new timer, as Mono does not fire a timer again while its Tick runs).
     Public Sub RunProgram(ParamArray steps() As Func(Of Boolean))
         Dim intStep As Integer = 0
         Dim datLast As Date = Now
-        Dim tmr As New Timer With {.Interval = 100}
-        AddHandler tmr.Tick, Sub()
-                                 If intStep >= steps.Length Then Return
-                                 If (Now - datLast).TotalSeconds > 60 Then Fail("step " & intStep & " never became possible")
-                                 Dim i As Integer = intStep
-                                 intStep = i + 1
-                                 If steps(i)() Then datLast = Now Else intStep = i
-                             End Sub
-        tmr.Start()
+        Dim tmr As Timer = Nothing
+        Dim tick As EventHandler = Nothing
+        Dim arm As Action = Sub()
+                                tmr = New Timer With {.Interval = 100}
+                                AddHandler tmr.Tick, tick
+                                tmr.Start()
+                            End Sub
+        tick = Sub(o, e)
+                   CType(o, Timer).Stop()
+                   If intStep >= steps.Length Then Return
+                   If (Now - datLast).TotalSeconds > 60 Then Fail("step " & intStep & " never became possible")
+                   arm()
+                   Dim i As Integer = intStep
+                   intStep = i + 1
+                   If steps(i)() Then datLast = Now Else intStep = i
+               End Sub
+        arm()
         mFrmH2276SAB.Main()
         tmr.Stop()
         Assert.Equal(steps.Length, intStep)
