@@ -270,6 +270,8 @@ Namespace Frmプリント範囲
                     Exit Sub
             End Select
             RaiseEvent Frmプリント範囲_Out(intKey)
+            ' 処理が開いた画面が閉じたあと、キー入力をこの画面へ戻す
+            If Visible AndAlso ActiveControl IsNot Nothing Then ActiveControl.Focus()
         End Sub
 
         Private Sub sub担当者入力()
