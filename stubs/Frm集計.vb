@@ -1,7 +1,7 @@
 ' Stand-ins for the maker's aggregation engines: Frm集計明細 (sales per producer/store/product from
 ' URTZM), Frm集計合計 (ledger totals per producer from URTZT) and Frmモニター明細 (sales rows from
-' URTZM). Each is a form that runs its query with the parameters the program set when it is
-' shown, fills its output table and closes itself.
+' URTZM). Each is a form that, every time it is shown, runs its query with the parameters the
+' program set, fills its output table and closes itself.
 Imports System.Data.Common
 
 Namespace Frm集計共通
@@ -47,7 +47,12 @@ Namespace Frm集計共通
         ' 集計を実行して出力テーブルを作る
         Protected MustOverride Sub sub集計実行()
 
-        Private Sub mFrm集計_Shown(sender As Object, e As EventArgs) Handles Me.Shown
+        ' 表示されるたびに（Shown は初回しか起きない）集計して閉じる
+        Private Sub mFrm集計_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
+            If Visible Then BeginInvoke(New MethodInvoker(AddressOf sub実行))
+        End Sub
+
+        Private Sub sub実行()
             gblnCancel = False
             Try
                 sub集計実行()

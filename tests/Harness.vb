@@ -179,6 +179,24 @@ Public Module Harness
                End Function
     End Function
 
+    Private Function Field(ByVal typ As Type, ByVal obj As Object, ByVal strName As String) As Object
+        Return typ.GetField(strName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(obj)
+    End Function
+
+    ' Saves as strFile in the file dialog that comes up (Cancel when Nothing), keeping its title,
+    ' folder and proposed name in Messages as "title|folder|name".
+    Public Function SaveAs(ByVal strFile As String) As Func(Of Boolean)
+        Return Function()
+                   Dim frm As Form = OpenForm("DialogForm")
+                   If frm Is Nothing Then Return False
+                   Dim dlg = CType(Field(frm.GetType(), frm, "owner"), FileDialog)
+                   Messages.Add(dlg.Title & "|" & dlg.InitialDirectory & "|" & dlg.FileName)
+                   If strFile IsNot Nothing Then CType(Field(GetType(FileDialog), dlg, "fileNameComboBox"), ComboBox).Text = strFile
+                   CType(Field(GetType(FileDialog), dlg, If(strFile Is Nothing, "cancelButton", "openSaveButton")), Button).PerformClick()
+                   Return True
+               End Function
+    End Function
+
     ' Types strText into the one-box dialog (password, staff) that comes up and presses OK, or Cancel when Nothing.
     Public Function Answer(ByVal strText As String) As Func(Of Boolean)
         Return Function()
