@@ -1,13 +1,13 @@
 #!/usr/bin/env bash
 # Installs what H2276SAB needs and this machine lacks (Mono, Xvfb, PostgreSQL, CUPS with the
-# CUPS-PDF printer, Japanese fonts), starts PostgreSQL and CUPS, and creates the databases
+# CUPS-PDF printer, Japanese fonts; poppler-utils for the tests), starts PostgreSQL and CUPS, and creates the databases
 # h2276sab (for the program) and h2276sab_test (for the tests) from src/DB/schema.sql and
 # stubs/sample-data.sql. Safe to run again: an existing database keeps its data.
 set -euo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
 as_root() { if [ "$(id -u)" = 0 ]; then "$@"; else sudo "$@"; fi; }
 
-pkgs="mono-complete xvfb xauth xdotool postgresql cups cups-client cups-bsd printer-driver-cups-pdf fonts-noto-cjk"
+pkgs="mono-complete xvfb xauth xdotool postgresql cups cups-client cups-bsd printer-driver-cups-pdf fonts-noto-cjk poppler-utils"
 missing=""
 for p in $pkgs; do dpkg -s "$p" >/dev/null 2>&1 || missing="$missing $p"; done
 if [ -n "$missing" ]; then

@@ -134,9 +134,10 @@ Public Module Harness
         End Get
     End Property
 
-    ' The print-range screen is up with no dialog over it.
+    ' The print-range screen is up with no dialog over it, and no key pressed is still at work
+    ' (the program's Refresh calls let the steps run while it works).
     Public Function Ready() As Boolean
-        Return Screen IsNot Nothing AndAlso Screen.Visible AndAlso Screen.Enabled AndAlso Screen.txt店舗From.Text <> ""
+        Return mintKeysAtWork = 0 AndAlso Screen IsNot Nothing AndAlso Screen.Visible AndAlso Screen.Enabled AndAlso Screen.txt店舗From.Text <> ""
     End Function
 
     Public Function Await(ByVal cond As Func(Of Boolean), ByVal act As Action) As Func(Of Boolean)
@@ -149,8 +150,14 @@ Public Module Harness
 
     ' Presses function key n (13–24: with Shift) on the print-range screen.
     Public Function Press(ByVal intKey As Integer) As Func(Of Boolean)
-        Return Await(AddressOf Ready, Sub() Screen.CntFP.cntFkey_Down_Chk(intKey))
+        Return Await(AddressOf Ready, Sub()
+                                          mintKeysAtWork += 1
+                                          Screen.CntFP.cntFkey_Down_Chk(intKey)
+                                          mintKeysAtWork -= 1
+                                      End Sub)
     End Function
+
+    Private mintKeysAtWork As Integer
 
     ' Types into a box of the print-range screen and leaves it for the next one.
     Public Function Enter(ByVal txt As Func(Of TextBox), ByVal strText As String) As Func(Of Boolean)
@@ -195,6 +202,40 @@ Public Module Harness
                    CType(Field(GetType(FileDialog), dlg, If(strFile Is Nothing, "cancelButton", "openSaveButton")), Button).PerformClick()
                    Return True
                End Function
+    End Function
+
+    ' Presses OK in the print dialog that comes up.
+    Public Function PrintOK() As Func(Of Boolean)
+        Return Function()
+                   Dim frm As Form = OpenForm("DialogForm")
+                   If frm Is Nothing OrElse Not TypeOf Field(frm.GetType(), frm, "owner") Is PrintDialog Then Return False
+                   CType(Field(GetType(PrintDialog), Field(frm.GetType(), frm, "owner"), "accept_button"), Button).PerformClick()
+                   Return True
+               End Function
+    End Function
+
+    ' The PDF files the CUPS-PDF printer has written.
+    Public Function Printed() As String()
+        Dim strDir As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Return If(Directory.Exists(strDir), Directory.GetFiles(strDir, "*.pdf"), New String() {})
+    End Function
+
+    ' Waits for the printer's next file after strBefore and gives its text.
+    Public Function PrintedText(ByVal strBefore() As String) As String
+        For i As Integer = 1 To 60
+            Dim strNew As String = Printed().Except(strBefore).FirstOrDefault()
+            Threading.Thread.Sleep(500)
+            If strNew IsNot Nothing Then Return Run("pdftotext", "-layout """ & strNew & """ -")
+        Next
+        Throw New Exception("nothing was printed")
+    End Function
+
+    Public Function Run(ByVal strCommand As String, ByVal strArgs As String) As String
+        Using p As Process = Process.Start(New ProcessStartInfo(strCommand, strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim strOut As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return strOut
+        End Using
     End Function
 
     ' Types strText into the one-box dialog (password, staff) that comes up and presses OK, or Cancel when Nothing.
