@@ -12,17 +12,8 @@ Namespace clsCommDB
 
         Protected Function fncTable(ByVal strSQL As String, ParamArray objPara() As Object) As DataTable
             Dim dt As New DataTable
-            Using cmd As DbCommand = mcnnMate.CreateCommand()
-                cmd.CommandText = strSQL
-                For i As Integer = 0 To objPara.Length - 1
-                    Dim p As DbParameter = cmd.CreateParameter()
-                    p.ParameterName = "p" & i
-                    p.Value = objPara(i)
-                    cmd.Parameters.Add(p)
-                Next
-                Using rd As DbDataReader = cmd.ExecuteReader()
-                    dt.Load(rd)
-                End Using
+            Using cmd As DbCommand = mclsCommDB.fncCommand(mcnnMate, strSQL, objPara), rd As DbDataReader = cmd.ExecuteReader()
+                dt.Load(rd)
             End Using
             Return dt
         End Function

@@ -88,7 +88,7 @@ End Namespace
 
 Namespace cntHaedPanel86
 
-    ' ヘッダーパネル：0 タイトル、1 PGMID、2 バージョン、3～8 店舗・端末・担当者、11 プリンター
+    ' ヘッダーパネル：0 タイトル、1 PGMID、2 バージョン、3～8 店舗・端末・担当者、11 プリンター (9, 10 は未使用)
     Public Class cntHeadPanel86
         Inherits UserControl
 
@@ -110,8 +110,6 @@ Namespace cntHaedPanel86
             For i As Integer = 3 To 8
                 mlblName(i).Location = New Point(10 + ((i - 3) \ 2) * 180 + ((i - 3) Mod 2) * 80, 52)
             Next
-            mlblName(9).Location = New Point(560, 30)
-            mlblName(10).Location = New Point(680, 30)
             mlblName(11).Location = New Point(560, 52)
             mcntHP_Init()
         End Sub

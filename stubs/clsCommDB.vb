@@ -102,15 +102,21 @@ Namespace clsCommDB
             End Try
         End Function
 
+        ' 値を @p0, @p1, ... で渡すコマンド
+        Friend Shared Function fncCommand(ByVal cnn As DbConnection, ByVal strSQL As String, ByVal objPara() As Object) As DbCommand
+            Dim cmd As DbCommand = cnn.CreateCommand()
+            cmd.CommandText = strSQL
+            For i As Integer = 0 To objPara.Length - 1
+                Dim p As DbParameter = cmd.CreateParameter()
+                p.ParameterName = "p" & i
+                p.Value = objPara(i)
+                cmd.Parameters.Add(p)
+            Next
+            Return cmd
+        End Function
+
         Private Function fncScalar(ByVal strSQL As String, ParamArray objPara() As Object) As Object
-            Using cmd As DbCommand = mcnnMate.CreateCommand()
-                cmd.CommandText = strSQL
-                For i As Integer = 0 To objPara.Length - 1
-                    Dim p As DbParameter = cmd.CreateParameter()
-                    p.ParameterName = "p" & i
-                    p.Value = objPara(i)
-                    cmd.Parameters.Add(p)
-                Next
+            Using cmd As DbCommand = fncCommand(mcnnMate, strSQL, objPara)
                 Return cmd.ExecuteScalar()
             End Using
         End Function
