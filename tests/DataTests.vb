@@ -12,8 +12,7 @@ Public Class DataTests
     Public Sub Csv_output_writes_the_statement_and_remembers_the_folder()
         If Spawned(Me, "0") Then Return
         Fresh()
-        Dim strDir As String = Path.Combine(Path.GetTempPath(), "H2276SAB-csv-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(strDir)
+        Dim strDir As String = NewFolder("csv")
         Dim strFile As String = Path.Combine(strDir, "statement.csv")
         RunProgram(Enter(Function() Screen.txt日付From, "2026/12/15"), Press(8), SaveAs(strFile),
                    Press(8), SaveAs(Nothing), Press(1))

@@ -81,6 +81,11 @@ Public Module Harness
         Sql(File.ReadAllText(Path.Combine(strRoot, "src", "DB", "schema.sql")) & File.ReadAllText(Path.Combine(strRoot, "stubs", "sample-data.sql")) & strSQL)
     End Sub
 
+    ' A new empty folder under the temporary folder.
+    Public Function NewFolder(ByVal strKind As String) As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "H2276SAB-" & strKind & "-" & Guid.NewGuid().ToString("N"))).FullName
+    End Function
+
     ' Runs strSQL on the test database and gives the rows of its last result.
     Public Function Sql(ByVal strSQL As String) As DataTable
         Dim dt As New DataTable

@@ -9,7 +9,7 @@ Public Class OutputTests
         Preview().Viewer1.Toolbar.ToolStrip.Items.Cast(Of ToolStripItem).First(Function(b) b.Text = strButton).PerformClick()
     End Sub
 
-    Private ReadOnly mstrLog As String = Path.Combine(Path.GetTempPath(), "H2276SAB-log-" & Guid.NewGuid().ToString("N"))
+    Private mstrLog As String
 
     Private Function Log() As String
         Return String.Concat(Directory.GetFiles(mstrLog).Select(AddressOf File.ReadAllText))
@@ -20,7 +20,7 @@ Public Class OutputTests
     <Fact>
     Public Sub Preview_shows_the_statement_and_prints_from_the_viewer()
         If Spawned(Me, "0") Then Return
-        Directory.CreateDirectory(mstrLog)
+        mstrLog = NewFolder("log")
         Fresh(strSetting:="XmlLOG_PATH=" & mstrLog)
         Dim strBefore() As String = Printed()
         Dim strTexts As List(Of String) = Nothing
@@ -51,7 +51,7 @@ Public Class OutputTests
     <Fact>
     Public Sub Direct_print_prints_at_once_and_only_type_0_turns_on_the_closing()
         If Spawned(Me, "0|1") Then Return
-        Directory.CreateDirectory(mstrLog)
+        mstrLog = NewFolder("log")
         Fresh(strSetting:="XmlLOG_PATH=" & mstrLog)
         Dim strBefore() As String = Printed()
         Dim blnF12 As Boolean = True
@@ -68,8 +68,7 @@ Public Class OutputTests
     Public Sub Pdf_output_writes_every_page_and_a_cancel_writes_nothing()
         If Spawned(Me, "0") Then Return
         Fresh()
-        Dim strDir As String = Path.Combine(Path.GetTempPath(), "H2276SAB-pdf-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(strDir)
+        Dim strDir As String = NewFolder("pdf")
         Dim blnF12 As Boolean
         RunProgram(Enter(Function() Screen.txt日付From, "2026/12/15"), Press(7), SaveAs(Path.Combine(strDir, "statement.pdf")),
                    Await(AddressOf Ready, Sub() blnF12 = Screen.CntFP.mcntFPintF_FUNC(12)),
