@@ -267,9 +267,8 @@ Namespace Frmプリント範囲
                     mblnChk_Cancel = True
                 Case 13
                     sub担当者入力()
-                    Exit Sub
             End Select
-            RaiseEvent Frmプリント範囲_Out(intKey)
+            If intKey <> 13 Then RaiseEvent Frmプリント範囲_Out(intKey)
             ' 処理が開いた画面が閉じたあと、キー入力をこの画面へ戻す
             If Visible AndAlso ActiveControl IsNot Nothing Then ActiveControl.Focus()
         End Sub

@@ -28,7 +28,8 @@ Public Class KeyTests
         If Spawned(Me, "0") Then Return
         Fresh()
         Dim strSeen As New List(Of String)
-        Dim see As Action = Sub() strSeen.Add(Screen.CntHP.mcntHP_NAME(8))
+        ' the staff shown, and the keyboard back on the box that had it
+        Dim see As Action = Sub() strSeen.Add(Screen.CntHP.mcntHP_NAME(8) & If(Screen.ActiveControl.Focused, "", " (no keyboard)"))
         RunProgram(Press(13), Answer("77"), Await(AddressOf Ready, see),
                    Press(13), Answer(Nothing), Await(AddressOf Ready, see),
                    Press(13), Answer("12a"), Await(AddressOf Ready, see),
