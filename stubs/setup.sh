@@ -17,7 +17,12 @@ fi
 
 # PostgreSQL
 ver=$(ls /etc/postgresql | sort -n | tail -1)
-pg_lsclusters -h | grep -q " online" || as_root pg_ctlcluster "$ver" main start
+if ! pg_lsclusters -h | grep -q " online"; then
+  # A socket lock left by a server that is not running (e.g. on a restored machine) names a PID
+  # that may now belong to another process, and would stop the server from starting.
+  as_root rm -f /var/run/postgresql/.s.PGSQL.*.lock
+  as_root pg_ctlcluster "$ver" main start
+fi
 for i in $(seq 30); do pg_isready -q -h 127.0.0.1 && break; sleep 1; done
 psql_pg() { as_root su postgres -c "psql -v ON_ERROR_STOP=1 -qtA $*"; }
 [ "$(psql_pg "-c \"SELECT 1 FROM pg_roles WHERE rolname = 'h2276sab'\"")" = 1 ] ||
