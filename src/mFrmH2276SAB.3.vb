@@ -746,14 +746,15 @@ Partial Public Class mFrmH2276SAB
         Dim strSQL As String = ""
 
         ' Marks unpaid, undeleted records of this company and supplier dated on or before the
-        ' closing date as paid on that date. The store is not part of the filter. The DATEPAIED =
-        ' 0 condition stops a rerun from restamping rows already closed.
+        ' closing date as paid on that date, at this store only. The DATEPAIED = 0 condition stops
+        ' a rerun from restamping rows already closed.
         Select Case gobjCommDB.Xml初期設定.XmlDB接続設定
             Case 0, 1
                 strSQL = ""
                 strSQL = strSQL & " UPDATE URTZM "
                 strSQL = strSQL & " SET DATEPAIED = " & gintDate
                 strSQL = strSQL & " WHERE KAISYA  = " & gintIni会社
+                strSQL = strSQL & " AND TENPO     = " & intTenpo
                 'ALL用 追加 2012.09 CI-20120710
                 strSQL = strSQL & " AND SIIRE     = " & intSiire
                 strSQL = strSQL & " AND DATEPAIED = 0 "
@@ -765,6 +766,7 @@ Partial Public Class mFrmH2276SAB
                 strSQL = strSQL & " UPDATE URTZM "
                 strSQL = strSQL & " SET DATEPAIED = " & gintDate
                 strSQL = strSQL & " WHERE KAISYA  = " & gintIni会社
+                strSQL = strSQL & " AND TENPO     = " & intTenpo
                 'ALL用 追加 2012.09 CI-20120710
                 strSQL = strSQL & " AND SIIRE     = " & intSiire
                 strSQL = strSQL & " AND DATEPAIED = 0 "

@@ -49,6 +49,7 @@ Partial Public Class mFrmH2276SAB
                 strSQL = strSQL & " UPDATE URTZT "
                 strSQL = strSQL & " SET DATA5    = " & gintDate
                 strSQL = strSQL & " WHERE KAISYA = " & gintIni会社
+                strSQL = strSQL & " AND TENPO    = " & intTenpo
                 strSQL = strSQL & " AND KYAKU    = " & intSiire
                 ' DATA5 = 0 selects entries not yet closed. A rerun for the same supplier keeps
                 ' the date already on stamped rows and only stamps rows added since.
@@ -69,6 +70,7 @@ Partial Public Class mFrmH2276SAB
 
                 strSQL = strSQL & " AND DKUBN IN( 70,71,72,73,74,75,76,77,78,100 ) "
 
+                strSQL = strSQL & " AND TENPO    = " & intTenpo
                 strSQL = strSQL & " AND KYAKU    = " & intSiire
                 strSQL = strSQL & " AND DATA5    = 0 "
                 strSQL = strSQL & " AND KUBN    = 70 "
