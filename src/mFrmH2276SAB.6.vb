@@ -169,10 +169,10 @@ Partial Public Class mFrmH2276SAB
                         With gFrm集計明細
                             sub集計明細_共通項目作成()
                             .ShowDialog()
-                            ' A cancel leaves the result True, so the later steps still run on
+                            ' A cancel makes the result False, so the later steps do not run on
                             ' what gdtbMain holds.
                             If .gblnCancel = True Then
-                                Fncデータ取得実行 = True
+                                Fncデータ取得実行 = False
                             Else
                                 subdtbData_To_dtbMain_Syori(1)
                             End If
@@ -223,7 +223,7 @@ Partial Public Class mFrmH2276SAB
 
                             .ShowDialog()
                             If .gblnCancel = True Then
-                                Fncデータ取得実行 = True
+                                Fncデータ取得実行 = False
                             Else
                                 subdtbData_To_dtbMain_Syori(11)
                             End If
@@ -243,7 +243,7 @@ Partial Public Class mFrmH2276SAB
                     sub集計合計_共通項目作成()
                     .ShowDialog()
                     If .gblnCancel = True Then
-                        Fncデータ取得実行 = True
+                        Fncデータ取得実行 = False
                     Else
                         subdtbData_To_dtbMain_Syori(2)
                     End If
@@ -253,7 +253,7 @@ Partial Public Class mFrmH2276SAB
                         sub集計合計_共通項目作成_RE()
                         .ShowDialog()
                         If .gblnCancel = True Then
-                            Fncデータ取得実行 = True
+                            Fncデータ取得実行 = False
                         Else
                             subdtbData_To_dtbMain_Syori(3)
                         End If

@@ -54,8 +54,14 @@ Public Class DataTests
                    Enter(Function() Screen.txt仕入先From, "900"), Enter(Function() Screen.txt仕入先To, "999"), Press(8), Reply(),
                    Enter(Function() Screen.txt仕入先From, "0"), Enter(Function() Screen.txt仕入先To, "999999"),
                    Enter(Function() Screen.txt日付From, "2026/11/01"), Press(8), Reply(),
+                   Await(AddressOf Ready, Sub() Sql("DROP TABLE URTZT")),
+                   Enter(Function() Screen.txt日付From, "2026/12/15"), Press(8), Reply(),
+                   Await(AddressOf Ready, Sub() Sql("DROP TABLE URTZM")), Press(8), Reply(),
                    Press(1))
-        Assert.Equal({"対象生産者はありませんでした。", "該当するデータがありません。"}, Messages)
+        ' A failed (cancelled) ledger, then sales aggregation stops the fetch after its message: no
+        ' later aggregation, and no file dialog.
+        Assert.Equal({"対象生産者はありませんでした。", "該当するデータがありません。", "42P01: relation ""urtzt"" does not exist", "42P01: relation ""urtzm"" does not exist"},
+                     Messages.Select(Function(m) m.Split({vbCr, vbLf}, StringSplitOptions.None)(0)))
     End Sub
 
 End Class
