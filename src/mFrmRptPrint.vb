@@ -12,10 +12,10 @@ Public Class mFrmRptPrint
 
 
     ''' <summary>
-    ''' Invalidated fires on every repaint request, so the size and zoom are reapplied each time.
-    ''' Case Else leaves StartPosition unchanged.
+    ''' The size and zoom are set once, when the form loads, so a later repaint keeps the user's
+    ''' changes. Case Else leaves StartPosition unchanged.
     ''' </summary>
-    Private Sub mFrmRptPrint_Invalidated(sender As Object, e As InvalidateEventArgs) Handles MyBase.Invalidated
+    Private Sub mFrmRptPrint_画面_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim objFrm画面 As cls画面.mcls画面
         objFrm画面 = gobj画面
         gobj画面.Pint画面解像度 = gobjCommDB.Xml初期設定.Xml画面解像度

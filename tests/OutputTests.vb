@@ -16,7 +16,8 @@ Public Class OutputTests
     End Function
 
     ' The viewer shows the statement: header, captions, a line a producer in the CSV's order; its F9
-    ' 印刷 prints through the print dialog and then F12 締実行 is on; F1 終了 closes it.
+    ' 印刷 prints through the print dialog, keeping the user's zoom, and then F12 締実行 is on; F1 終了
+    ' closes it.
     <Fact>
     Public Sub Preview_shows_the_statement_and_prints_from_the_viewer()
         If Spawned(Me, "0") Then Return
@@ -25,16 +26,19 @@ Public Class OutputTests
         Dim strBefore() As String = Printed()
         Dim strTexts As List(Of String) = Nothing
         Dim blnF12() As Boolean = {True, False}
+        Dim sngZoom As Single
         RunProgram(Enter(Function() Screen.txt日付From, "2026/12/15"),
                    Await(AddressOf Ready, Sub() blnF12(0) = Screen.CntFP.mcntFPintF_FUNC(12)),
                    Press(5), Await(Function() Preview() IsNot Nothing, Sub()
                                                                           strTexts = Preview().Viewer1.Document.Pages(0).Texts
+                                                                          Preview().Viewer1.ReportViewer.Zoom = 1.5F
                                                                           Click("F9 印刷")
                                                                       End Sub),
-                   PrintOK(), Await(AddressOf Ready, Sub() blnF12(1) = Screen.CntFP.mcntFPintF_FUNC(12)),
+                   Await(Function() True, Sub() sngZoom = Preview().Viewer1.ReportViewer.Zoom), PrintOK(), Await(AddressOf Ready, Sub() blnF12(1) = Screen.CntFP.mcntFPintF_FUNC(12)),
                    Press(5), Await(Function() Preview() IsNot Nothing, Sub() Click("F1 終了")),
                    Press(1))
         Assert.Equal({False, True}, blnF12)
+        Assert.Equal(1.5F, sngZoom)
         Assert.Subset(New HashSet(Of String)(strTexts), New HashSet(Of String)({"精算票(個店)", "2026年12月15日 締切", "1 本店"}))
         Dim strLines As String = String.Join("|", strTexts)
         Assert.Contains("呼出#|組合員氏名|支所#|支所名|支店#|支店名|繰越金額|売上数|合計金額|手数料|ラベル代|経費調整|振手数|支払金額|次回繰越|口座種別|口座|口座名義", strLines)
