@@ -66,7 +66,7 @@ Partial Public Class mFrmH2276SAB
                 Case 17                         '設定
                     FrmH2276SABA_設定_frm = New FrmH2276SABA_設定
                     FrmH2276SABA_設定_frm.ShowDialog()
-                    FrmH2276SABA_設定_frm = Nothing
+                    FrmH2276SABA_設定_frm.Dispose()
                     .CntFP.cntsubFP_Disp(1)
 
                 Case 1 '終了
@@ -89,7 +89,7 @@ Partial Public Class mFrmH2276SAB
                             ' been written.
                             gintPrintType = 1
                             FrmPrint.ShowDialog()
-                            FrmPrint = Nothing
+                            FrmPrint.Dispose()
 
                         End If
                     End If
@@ -121,7 +121,7 @@ Partial Public Class mFrmH2276SAB
                             gFrmプリント範囲.CntFP.Refresh()
 
                             FrmPrint.ShowDialog()
-                            FrmPrint = Nothing
+                            FrmPrint.Dispose()
 
                             With gobjCommDB
                                 If .FncGET_MSG(25, 25) = True Then
@@ -164,7 +164,7 @@ Partial Public Class mFrmH2276SAB
                                 ' status has already shown its own message.
                                 gintPrintType = 3
                                 FrmPrint.ShowDialog()
-                                FrmPrint = Nothing
+                                FrmPrint.Dispose()
                             End If
 
                         Else
