@@ -60,7 +60,8 @@ Namespace Frm集計共通
                 MsgBox(ex.Message)
                 gblnCancel = True
             End Try
-            Close()
+            ' 結果を設定して閉じる（Mono は他のモーダル画面がアクティブのままだと Close を無視する）
+            DialogResult = If(gblnCancel, DialogResult.Cancel, DialogResult.OK)
         End Sub
 
         ' 基本パラメータのうち抽出指定のあるものを「列 BETWEEN From AND To」にする
