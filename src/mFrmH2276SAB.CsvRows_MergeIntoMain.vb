@@ -276,11 +276,11 @@ Partial Public Class mFrmH2276SAB
         ' no fee calculation.
         Select Case gintTax_Item
             Case 0
-                Call sub手数料計算_Set_v11380(dROW("GSIIRE"), dROW("GTENPO"), dROW("GSYOHN"), dROW("URIALL_URKEI"))                     '手数料計算 
+                Call sub手数料計算_Set(dROW("GSIIRE"), dROW("GTENPO"), dROW("GSYOHN"), dROW("URIALL_URKEI"))                     '手数料計算 
             Case 1
 
             Case 2
-                Call sub手数料計算_Set_v11380(dROW("GSIIRE"), dROW("GTENPO"), dROW("GSYOHN"), dROW("URIALL_URKEIS"))
+                Call sub手数料計算_Set(dROW("GSIIRE"), dROW("GTENPO"), dROW("GSYOHN"), dROW("URIALL_URKEIS"))
         End Select
 
 
@@ -476,7 +476,7 @@ NextRec:
         End If
 
         ' The fee always uses sales before tax here, whatever gintTax_Item is.
-        Call sub手数料計算_Set_v11380(dRow("SIIRE"), dRow("TENPO"), dRow("JAN"), dRow("URKEI"))   '手数料計算 
+        Call sub手数料計算_Set(dRow("SIIRE"), dRow("TENPO"), dRow("JAN"), dRow("URKEI"))   '手数料計算 
 
 NextRec:
 

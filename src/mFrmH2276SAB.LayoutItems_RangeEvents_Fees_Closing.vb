@@ -394,7 +394,7 @@ Partial Public Class mFrmH2276SAB
     '***************************************************
     '*　Function Name   ： sub手数料計算_Set関数
     '***************************************************
-    Private Sub sub手数料計算_Set_v11380(ByVal intSiire As Integer, ByVal intTenpo As Integer, ByVal lngSyohn As Long, ByVal decKingaku As Decimal)
+    Private Sub sub手数料計算_Set(ByVal intSiire As Integer, ByVal intTenpo As Integer, ByVal lngSyohn As Long, ByVal decKingaku As Decimal)
         Dim intTesuKbn As Integer = 0
         Dim decBubikiTesu As Decimal = 0
         Dim decBubikSyn As Decimal = 0
