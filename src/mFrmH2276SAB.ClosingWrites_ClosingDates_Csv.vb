@@ -254,7 +254,7 @@ Partial Public Class mFrmH2276SAB
         ' Same row layout as FncUrtzT_UpDate_SA_ZAN, with two differences. DKUBN is written as
         ' passed, without checking the code. The amount always goes to DATA1 and intTESUURYO to
         ' DATA2.
-        Dim blnFncUrtzT_UpDate_SA_ZAN As Boolean = True      'ﾘﾀｰﾝ値
+        Dim blnFncUrtzT_UpDate_SA_ZAN_TOTAL As Boolean = True      'ﾘﾀｰﾝ値
         Dim strSQL As String
         Dim objURTZ As clsURTZ.ClsURTZ = gobjURTZ
 
@@ -346,10 +346,10 @@ Partial Public Class mFrmH2276SAB
         strSQL = strSQL & "     ) "
 
         If FncSQL_write_Exec(strSQL) = -1 Then
-            blnFncUrtzT_UpDate_SA_ZAN = False
+            blnFncUrtzT_UpDate_SA_ZAN_TOTAL = False
         End If
 
-        FncUrtzT_UpDate_SA_ZAN_TOTAL = blnFncUrtzT_UpDate_SA_ZAN
+        FncUrtzT_UpDate_SA_ZAN_TOTAL = blnFncUrtzT_UpDate_SA_ZAN_TOTAL
 
         '*** コマンド文終了 ***
         objURTZ = Nothing
@@ -472,7 +472,7 @@ Partial Public Class mFrmH2276SAB
 
         ' Writes one DKUBN 197 row for a closing-list row, carrying its totals in DATA1 to DATA11.
         Dim strSQL As String                               'sql文格納を格納
-        Dim blnFncUrtzT_UpDate_SA_ZAN As Boolean = True      'ﾘﾀｰﾝ値
+        Dim blnFncUrtzT_UpDate_Sime_Data As Boolean = True      'ﾘﾀｰﾝ値
         Dim objURTZ As clsURTZ.ClsURTZ = gobjURTZ
         strSQL = ""
         strSQL = strSQL & " INSERT   INTO  URTZT  ( "
@@ -566,10 +566,10 @@ Partial Public Class mFrmH2276SAB
         strSQL = strSQL & "     ) "
 
         If FncSQL_write_Exec(strSQL) = -1 Then
-            blnFncUrtzT_UpDate_SA_ZAN = False
+            blnFncUrtzT_UpDate_Sime_Data = False
         End If
 
-        FncUrtzT_UpDate_Sime_Data = blnFncUrtzT_UpDate_SA_ZAN
+        FncUrtzT_UpDate_Sime_Data = blnFncUrtzT_UpDate_Sime_Data
         objURTZ = Nothing
 
     End Function
@@ -788,14 +788,14 @@ Partial Public Class mFrmH2276SAB
     '# 備考：
     '#**********************************************************************************
     Private Function fncCSV_Write_Head() As Boolean
-        Dim intTitleName As String
+        Dim strTitleName As String
         Dim strCsv As String
 
         ' Full-width and half-width spaces are both removed from the title, as in the file name
         ' set in subＣＳＶ書出処理.
-        intTitleName = Replace(Replace(gHeaderTitle, cPUB_ZENKAKU_SPACE, ""), cPUB_HANKAKU_SPACE, "") & "(" & gstrPGMID & ")"
+        strTitleName = Replace(Replace(gHeaderTitle, cPUB_ZENKAKU_SPACE, ""), cPUB_HANKAKU_SPACE, "") & "(" & gstrPGMID & ")"
 
-        strCsv = intTitleName
+        strCsv = strTitleName
         strCsv = strCsv & ",,"
         ' Header row: title, two empty cells, then the closing date. For example, 12345678 becomes
         ' "1234年56月78日 締切".
