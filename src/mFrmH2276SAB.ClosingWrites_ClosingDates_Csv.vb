@@ -110,7 +110,6 @@ Partial Public Class mFrmH2276SAB
 
         Dim blnFncUrtzT_UpDate_SA_ZAN As Boolean = True      'ﾘﾀｰﾝ値
         Dim strSQL As String
-        Dim objURTZ As clsURTZ.ClsURTZ = gobjURTZ
 
         strSQL = ""
         strSQL = strSQL & " INSERT   INTO  URTZT  ( "
@@ -227,7 +226,6 @@ Partial Public Class mFrmH2276SAB
         FncUrtzT_UpDate_SA_ZAN = blnFncUrtzT_UpDate_SA_ZAN
 
         '*** コマンド文終了 ***
-        objURTZ = Nothing
 
     End Function
 
@@ -256,7 +254,6 @@ Partial Public Class mFrmH2276SAB
         ' DATA2.
         Dim blnFncUrtzT_UpDate_SA_ZAN_TOTAL As Boolean = True      'ﾘﾀｰﾝ値
         Dim strSQL As String
-        Dim objURTZ As clsURTZ.ClsURTZ = gobjURTZ
 
         strSQL = ""
         strSQL = strSQL & " INSERT   INTO  URTZT  ( "
@@ -352,7 +349,6 @@ Partial Public Class mFrmH2276SAB
         FncUrtzT_UpDate_SA_ZAN_TOTAL = blnFncUrtzT_UpDate_SA_ZAN_TOTAL
 
         '*** コマンド文終了 ***
-        objURTZ = Nothing
 
     End Function
 
@@ -473,7 +469,6 @@ Partial Public Class mFrmH2276SAB
         ' Writes one DKUBN 197 row for a closing-list row, carrying its totals in DATA1 to DATA11.
         Dim strSQL As String                               'sql文格納を格納
         Dim blnFncUrtzT_UpDate_Sime_Data As Boolean = True      'ﾘﾀｰﾝ値
-        Dim objURTZ As clsURTZ.ClsURTZ = gobjURTZ
         strSQL = ""
         strSQL = strSQL & " INSERT   INTO  URTZT  ( "
 
@@ -570,7 +565,6 @@ Partial Public Class mFrmH2276SAB
         End If
 
         FncUrtzT_UpDate_Sime_Data = blnFncUrtzT_UpDate_Sime_Data
-        objURTZ = Nothing
 
     End Function
 #End Region
@@ -689,7 +683,6 @@ Partial Public Class mFrmH2276SAB
     '#**********************************************************************************
     Private Sub subＣＳＶ書出処理()
 
-        Dim strFILE As String
         Dim intCSV_Status As Integer
 
         '開始メッセージ
@@ -722,7 +715,6 @@ Partial Public Class mFrmH2276SAB
         '***ファイル書込み子プログラムコール(ファイル書込み子)***
         '--- ファイル書込み ---
         gobjCommDB.pfcCSV_Write_Main()
-        strFILE = gobjCommDB.mstrCSV_Write_File_Name
         intCSV_Status = gobjCommDB.mintCSV_Write_Status
 
         'ステータスＮＯ判定

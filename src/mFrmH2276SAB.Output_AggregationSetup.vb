@@ -615,7 +615,6 @@ Partial Public Class mFrmH2276SAB
     ''' treats only 0 as success.
     ''' </summary>
     Private Function subPDFFile_Out() As Integer
-        Dim strFileName As String
 
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＰＤＦ書出し"
         gobjCommDB.mstrCSV_Write_Path = gstrIniPDF_PATH
@@ -624,8 +623,6 @@ Partial Public Class mFrmH2276SAB
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
 
         gobjCommDB.pfcCSV_Write_Main()
-
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
 
         Select Case gobjCommDB.mintCSV_Write_Status
 

@@ -16,12 +16,10 @@ Public Class mFrmRptPrint
     ''' changes. Case Else leaves StartPosition unchanged.
     ''' </summary>
     Private Sub mFrmRptPrint_画面_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim objFrm画面 As cls画面.mcls画面
-        objFrm画面 = gobj画面
         gobj画面.Pint画面解像度 = gobjCommDB.Xml初期設定.Xml画面解像度
-        objFrm画面.sub画面Check()
+        gobj画面.sub画面Check()
         '画面サイズ
-        Select Case objFrm画面.PintStartPosition
+        Select Case gobj画面.PintStartPosition
             Case 0
                 Me.StartPosition = FormStartPosition.CenterScreen   'フォーム自身を中央に配置
             Case 1
@@ -29,12 +27,11 @@ Public Class mFrmRptPrint
                 Me.Location = New Point(0, 0)
             Case Else
         End Select
-        Me.Size = New System.Drawing.Size(objFrm画面.PintFrmWidth, objFrm画面.PintFrmHeight)
-        Viewer1.Height = objFrm画面.PintVewHeight
-        Viewer1.Width = objFrm画面.PintVewWidth
+        Me.Size = New System.Drawing.Size(gobj画面.PintFrmWidth, gobj画面.PintFrmHeight)
+        Viewer1.Height = gobj画面.PintVewHeight
+        Viewer1.Width = gobj画面.PintVewWidth
         '表示倍率
         Viewer1.ReportViewer.Zoom = gobj画面.PdecZoom
-        objFrm画面 = Nothing
     End Sub
 
     Private Sub mFrmRptPrint_get_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
