@@ -595,7 +595,7 @@ Partial Public Class mFrmH2276SAB
                          " WHERE KAISYA = " & gintIni会社
             ' CInt throws on empty or non-numeric store text before the query runs, and there is
             ' no Try here.
-            strSQL = strSQL & "  AND  TENPO = " & CInt(CType(.txt店舗From, TextBox).Text)
+            strSQL = strSQL & "  AND  TENPO = " & CInt(.txt店舗From.Text)
             ' GROUP BY lists each closing date once, and DESC puts the latest first. Rows(0) is
             ' the latest closing and Rows(1) the one before.
             strSQL = strSQL & " GROUP BY  DATEPAIED ORDER BY DATEPAIED desc "
@@ -603,28 +603,28 @@ Partial Public Class mFrmH2276SAB
             If FncSQL_Read_Exec(strSQL, gdtbSIME) = True Then
                 Select Case gdtbSIME.Rows.Count
                     Case 0
-                        CType(.txtレポートFrom, TextBox).Text = "0000/00/00"
-                        CType(.txtレジFrom, TextBox).Text = "0000/00/00"
+                        .txtレポートFrom.Text = "0000/00/00"
+                        .txtレジFrom.Text = "0000/00/00"
 
                     ' With only one closing, the second box shows 0000/00/00.
                     Case 1
                         RowM = gdtbSIME.Rows(0)
                         ' The integer date is formatted digit by digit, so 12345678 becomes
                         ' "1234/56/78".
-                        CType(.txtレポートFrom, TextBox).Text = Format(CInt(RowM("DATEPAIED")), "0000/00/00")
-                        CType(.txtレジFrom, TextBox).Text = "0000/00/00"
+                        .txtレポートFrom.Text = Format(CInt(RowM("DATEPAIED")), "0000/00/00")
+                        .txtレジFrom.Text = "0000/00/00"
 
                     Case Else
                         RowM = gdtbSIME.Rows(0)
-                        CType(.txtレポートFrom, TextBox).Text = Format(CInt(RowM("DATEPAIED")), "0000/00/00")
+                        .txtレポートFrom.Text = Format(CInt(RowM("DATEPAIED")), "0000/00/00")
                         RowM = gdtbSIME.Rows(1)
-                        CType(.txtレジFrom, TextBox).Text = Format(CInt(RowM("DATEPAIED")), "0000/00/00")
+                        .txtレジFrom.Text = Format(CInt(RowM("DATEPAIED")), "0000/00/00")
 
                 End Select
             Else
                 ' A failed query is shown the same way as no closing at all.
-                CType(.txtレポートFrom, TextBox).Text = "0000/00/00"
-                CType(.txtレジFrom, TextBox).Text = "0000/00/00"
+                .txtレポートFrom.Text = "0000/00/00"
+                .txtレジFrom.Text = "0000/00/00"
             End If
         End With
 
