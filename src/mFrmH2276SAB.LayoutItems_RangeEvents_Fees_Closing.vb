@@ -111,7 +111,7 @@ Partial Public Class mFrmH2276SAB
 
             ' Item 16 holds fixed strings for a blank initial value, where the other items hold
             ' numbers.
-            If intI = 16 Then
+            If intI = enm項目.syncd Then
                 .mstrInitFrom = strData(13)            '初期値ブランク用固定文字列 From
                 .mstrInitTo = Trim(strData(14))        '初期値ブランク用固定文字列 To
             Else
@@ -273,7 +273,7 @@ Partial Public Class mFrmH2276SAB
         With gFrmプリント範囲
 
             Select Case e
-                Case 1
+                Case enm項目.tencd2
                     ' Leaving the store field refreshes its name and, when shown, the closed date.
                     .lbl店舗NmFrom.Text = gFnc店舗名称取得(.txt店舗From.Text)
 
