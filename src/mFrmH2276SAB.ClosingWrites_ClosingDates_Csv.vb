@@ -364,7 +364,7 @@ Partial Public Class mFrmH2276SAB
         ' Returns the affected row count, or -1 on any exception. mcmdMate must already exist:
         ' unlike FncSQL_Read_Exec this function does not create it, and a Nothing command ends in
         ' the Catch with -1.
-        Dim lngRtn As Integer = 0
+        Dim intRtn As Integer = 0
 
         Try
             With mcmdMate
@@ -379,16 +379,16 @@ Partial Public Class mFrmH2276SAB
             mcmdMate.Transaction = mtrnOracle
 
             '追加、削除、更新処理実行
-            lngRtn = mcmdMate.ExecuteNonQuery
+            intRtn = mcmdMate.ExecuteNonQuery
 
         Catch ex As Exception
             ' The error is logged with the SQL text and not rethrown. Callers only ever see -1.
             gobjCommDB.psbログ出力ERR(gstrPGMID, strSQL, Nothing)
-            lngRtn = -1
+            intRtn = -1
 
         End Try
 
-        Return lngRtn
+        Return intRtn
 
     End Function
 

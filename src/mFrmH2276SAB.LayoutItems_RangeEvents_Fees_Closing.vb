@@ -460,10 +460,10 @@ Partial Public Class mFrmH2276SAB
     ''' </summary>
     Private Sub SubgdtbTesu_Set(ByVal intSiire As Integer, ByVal decBubik As Decimal, ByVal decUrkei As Decimal)
         Dim dm As DataRow
-        Dim strKeys(1) As Object
-        strKeys(0) = intSiire
-        strKeys(1) = decBubik
-        dm = gdtbTESU.Rows.Find(strKeys)
+        Dim objKeys(1) As Object
+        objKeys(0) = intSiire
+        objKeys(1) = decBubik
+        dm = gdtbTESU.Rows.Find(objKeys)
         If dm Is Nothing Then
             dm = gdtbTESU.NewRow
             dm.Item("SIIRE") = intSiire
