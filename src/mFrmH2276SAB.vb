@@ -314,13 +314,13 @@ Partial Public Class mFrmH2276SAB
             ' unchanged.
             Select Case gint処理タイプ
                 Case 0
-                    gHeaderTitle = RTrim(gudt項目Data(0).mstrMemo1)
+                    gHeaderTitle = RTrim(gudt項目Data(enm項目.Title).mstrMemo1)
                 Case 2
-                    gHeaderTitle = RTrim(gudt項目Data(0).mstrMemo1) & "[再発行]"
+                    gHeaderTitle = RTrim(gudt項目Data(enm項目.Title).mstrMemo1) & "[再発行]"
                 Case 1
-                    gHeaderTitle = RTrim(gudt項目Data(0).mstrMemo2)
+                    gHeaderTitle = RTrim(gudt項目Data(enm項目.Title).mstrMemo2)
             End Select
-            gHeaderTitle1 = RTrim(gudt項目Data(0).mstrMemo2)
+            gHeaderTitle1 = RTrim(gudt項目Data(enm項目.Title).mstrMemo2)
             .Text = " "
 
             ''画面項目設定
